@@ -273,9 +273,9 @@ Module modCommissionCompute1
         For numCtr = 0 To 8
             aryRngttlpss1(numCtr) = 0
         Next
-        ' Bin i counts salaries from bound i up to but not including bound i + 1. A salary fitting
-        ' none of the first eight bins, including one below the first bound, is counted in the
-        ' last bin. A bin can only match when its two bounds ascend.
+        ' Bin i counts salaries from bound i up to but not including bound i + 1; the last bin
+        ' counts those at or above the ninth bound. A salary below the first bound is counted in
+        ' no bin. A bin can only match when its two bounds ascend.
         For numCtr = 0 To numAryval
             If arySpsalarypss2(numCtr) >= aryRngboundspss1(0) And arySpsalarypss2(numCtr) < aryRngboundspss1(1) Then
                 aryRngttlpss1(0) += 1
@@ -293,7 +293,7 @@ Module modCommissionCompute1
                 aryRngttlpss1(6) += 1
             ElseIf arySpsalarypss2(numCtr) >= aryRngboundspss1(7) And arySpsalarypss2(numCtr) < aryRngboundspss1(8) Then
                 aryRngttlpss1(7) += 1
-            Else
+            ElseIf arySpsalarypss2(numCtr) >= aryRngboundspss1(8) Then
                 aryRngttlpss1(8) += 1
             End If
         Next
