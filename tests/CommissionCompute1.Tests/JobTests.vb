@@ -1,7 +1,3 @@
-Imports System.Diagnostics
-Imports System.IO
-Imports Xunit
-
 ''' <summary>
 ''' Each test starts the built program, types its answers at the prompts through standard input
 ''' and reads back what it printed.
