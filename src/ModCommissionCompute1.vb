@@ -445,24 +445,24 @@ Module modCommissionCompute1
     ''' position i in ascending ID order. IDs {30, 10, 20} give {1, 2, 0}.
     ''' </summary>
     Function SortId(ByVal arySpidpss2() As Integer, ByVal aryOrdrnewpss1() As Integer)
-        Dim bln1tmp, bln1, bln2 As Integer
+        Dim numOrdrtmp, numIdtmp, numSortpass As Integer
         ' The IDs are cloned so the sort rearranges only a copy. The caller's records stay put
         ' until OrderArrays applies the returned order.
         arySpidpss2 = CType(arySpidpss2.Clone(), Integer())
         For numCtr = 0 To numAryval
             aryOrdrnewpss1(numCtr) = numCtr
         Next
-        For bln2 = 1 To numAryval
+        For numSortpass = 1 To numAryval
             For numCtr = 0 To numAryval - 1
-                bln1 = arySpidpss2(numCtr)
-                bln1tmp = aryOrdrnewpss1(numCtr)
+                numIdtmp = arySpidpss2(numCtr)
+                numOrdrtmp = aryOrdrnewpss1(numCtr)
                 ' Strict > never swaps equal IDs, so records sharing an ID keep their entered
                 ' order.
                 If arySpidpss2(numCtr) > arySpidpss2(numCtr + 1) Then
                     arySpidpss2(numCtr) = arySpidpss2(numCtr + 1)
-                    arySpidpss2(numCtr + 1) = bln1
+                    arySpidpss2(numCtr + 1) = numIdtmp
                     aryOrdrnewpss1(numCtr) = aryOrdrnewpss1(numCtr + 1)
-                    aryOrdrnewpss1(numCtr + 1) = bln1tmp
+                    aryOrdrnewpss1(numCtr + 1) = numOrdrtmp
                 End If
             Next
         Next
@@ -473,21 +473,21 @@ Module modCommissionCompute1
     ''' This uses the same permutation scheme as SortId, keyed on total sales in ascending order.
     ''' </summary>
     Function SortSales(ByVal arySpsalespss2() As Double, ByVal aryOrdrnewpss2() As Integer)
-        Dim bln1tmp, bln2 As Integer
-        Dim bln1 As Double
+        Dim numOrdrtmp, numSortpass As Integer
+        Dim dblSalestmp As Double
         arySpsalespss2 = CType(arySpsalespss2.Clone(), Double())
         For numCtr = 0 To numAryval
             aryOrdrnewpss2(numCtr) = numCtr
         Next
-        For bln2 = 1 To numAryval
+        For numSortpass = 1 To numAryval
             For numCtr = 0 To numAryval - 1
-                bln1 = arySpsalespss2(numCtr)
-                bln1tmp = aryOrdrnewpss2(numCtr)
+                dblSalestmp = arySpsalespss2(numCtr)
+                numOrdrtmp = aryOrdrnewpss2(numCtr)
                 If arySpsalespss2(numCtr) > arySpsalespss2(numCtr + 1) Then
                     arySpsalespss2(numCtr) = arySpsalespss2(numCtr + 1)
-                    arySpsalespss2(numCtr + 1) = bln1
+                    arySpsalespss2(numCtr + 1) = dblSalestmp
                     aryOrdrnewpss2(numCtr) = aryOrdrnewpss2(numCtr + 1)
-                    aryOrdrnewpss2(numCtr + 1) = bln1tmp
+                    aryOrdrnewpss2(numCtr + 1) = numOrdrtmp
                 End If
             Next
         Next
