@@ -96,14 +96,14 @@ Module modCommissionCompute1
         Dim mnu As Integer
         Dim paschk As Integer
         Dim aryRngttl() As Integer = {0, 0, 0, 0, 0, 0, 0, 0, 0}
-        Dim aryRngbounds2() As Double = {200, 300, 400, 500, 600, 700, 800, 900, 1000}
+        Dim aryRngbounds() As Double = {200, 300, 400, 500, 600, 700, 800, 900, 1000}
         Dim aryRng(8) As String
         ' Each label pairs a bound with the next, e.g. "200 to under 300". The ninth bound has no
         ' upper limit.
         For numCtr = 0 To 7
-            aryRng(numCtr) = aryRngbounds2(numCtr) & " to under " & aryRngbounds2(numCtr + 1)
+            aryRng(numCtr) = aryRngbounds(numCtr) & " to under " & aryRngbounds(numCtr + 1)
         Next
-        aryRng(8) = aryRngbounds2(8) & "    and over"
+        aryRng(8) = aryRngbounds(8) & "    and over"
         ' Only ExitProg changes numPrglp, so the menu repeats until it receives something other
         ' than 1.
         While numPrglp = 1
@@ -154,7 +154,7 @@ Module modCommissionCompute1
                     Case 3
                         ' This counts whatever salaries option 2 last stored; salaries never
                         ' computed are 0.
-                        aryRngttl = TallyRangeTtl(arySpsalary, aryRngttl, aryRngbounds2)
+                        aryRngttl = TallyRangeTtl(arySpsalary, aryRngttl, aryRngbounds)
                     Case 4
                         Console.WriteLine(" ")
                         DisplayData(arySpid, arySplname, arySpfname, arySpsales, arySpsalary)
@@ -169,7 +169,7 @@ Module modCommissionCompute1
                         Console.WriteLine(" ")
                     Case 7
                         Console.WriteLine(" ")
-                        EditRange(aryRngbounds2, aryRng)
+                        EditRange(aryRngbounds, aryRng)
                         Console.WriteLine(" ")
                     Case 8
                         Console.WriteLine("Changing the base salary reqiures Manager approval.")
@@ -239,10 +239,10 @@ Module modCommissionCompute1
     End Function
 
     Function EnterLname()
-        Dim stzLastntnm As String
+        Dim stzLastnm As String
         Console.WriteLine("Please enter last name for entry #{0}: ", numCtr + 1)
-        stzLastntnm = Console.ReadLine
-        Return stzLastntnm
+        stzLastnm = Console.ReadLine
+        Return stzLastnm
     End Function
 
     Function EnterFname()
