@@ -378,8 +378,7 @@ Module modCommissionCompute1
         Console.WriteLine(vbTab & "-----")
         For numCtr = 0 To 8
             System.Threading.Thread.Sleep(numSlptm)
-            Dim strPrintstr As String = vbTab & numCtr + 1 & ".) "
-            Console.WriteLine(strPrintstr & aryRng(numCtr))
+            Console.WriteLine(vbTab & numCtr + 1 & ".) " & aryRng(numCtr))
         Next
         For numCtr = 0 To 8
             Console.WriteLine("Enter new lower limit boundry for range #{0}", numCtr + 1)
@@ -546,14 +545,13 @@ Module modCommissionCompute1
     ''' This only prints a boxed warning; each caller sets the replacement value itself.
     ''' </summary>
     Public Sub errormsg(ByVal stzType As String, ByVal stzMessage As String)
-        Dim stzNewline As String = " "
-        Console.WriteLine(stzNewline)
+        Console.WriteLine(" ")
         Console.WriteLine("**************************************************")
         Console.WriteLine("Warning: Exception caught")
         Console.WriteLine("Type   : " & stzType)
         Console.WriteLine("Message: " & stzMessage)
         Console.WriteLine("**************************************************")
-        Console.WriteLine(stzNewline)
+        Console.WriteLine(" ")
     End Sub
 
     Sub TrailerMessage()
